@@ -139,6 +139,23 @@ Public Class Form1
 
     End Sub
 
+    ' Returns the first folder, strDir itself or one below it, that holds strFile, or "" when
+    ' none does. Given strDirs, it instead adds every such folder to strDirs in a new slot,
+    ' without the trailing "\".
+    Private Function fileFinder(ByVal strDir As String, ByVal strFile As String, Optional ByRef strDirs() As String = Nothing) As String
+        If File.Exists(strDir.TrimEnd("\"c) + "\" + strFile) Then
+            If strDirs Is Nothing Then Return strDir
+            ReDim Preserve strDirs(strDirs.Length)
+            strDirs(strDirs.Length - 1) = strDir.TrimEnd("\"c)
+        End If
+        Dim strSubDir, strFound As String
+        For Each strSubDir In Directory.GetDirectories(strDir)
+            strFound = fileFinder(strSubDir, strFile, strDirs)
+            If strFound <> "" Then Return strFound
+        Next
+        Return ""
+    End Function
+
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         Dim frmAbout1 As New frmAbout
         frmAbout1.Show()
@@ -215,6 +232,26 @@ Public Class Form1
             clbGaugeList.Items.Add(strGaugeList(intCount))
         Next
 
+    End Sub
+
+    ' Sorts intUsage lowest first and moves the entries of strGaugeList in step. Equal counts
+    ' keep their order.
+    Private Sub doubleSort(ByVal intUsage() As Int16, ByVal strGaugeList() As String)
+        Dim i, j As Integer
+        Dim intKey As Int16
+        Dim strKey As String
+        For i = 1 To strGaugeList.Length - 1
+            intKey = intUsage(i)
+            strKey = strGaugeList(i)
+            j = i - 1
+            Do While j >= 0 AndAlso intUsage(j) > intKey
+                intUsage(j + 1) = intUsage(j)
+                strGaugeList(j + 1) = strGaugeList(j)
+                j -= 1
+            Loop
+            intUsage(j + 1) = intKey
+            strGaugeList(j + 1) = strKey
+        Next
     End Sub
 
     Private Sub btnChkAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChkAll.Click
