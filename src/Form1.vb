@@ -19,6 +19,8 @@ Public Class Form1
         ' selected path itself for fs9.exe.
         Do
             If fbdFSDir.ShowDialog() = DialogResult.Cancel Then
+                ' Mono sets the menu on the window after Load and fails if Load has closed it.
+                Me.Menu = Nothing
                 Me.Close()
                 Exit Sub
             End If
