@@ -51,9 +51,9 @@ Public Class Form1Tests
     End Function
 
     ' Starts Form1 on strRoot and, with inventory, clicks Start Inventory.
-    Private Sub StartOn(ByVal strPath As String, Optional ByVal inventory As Boolean = False)
+    Private Sub StartOn(Optional ByVal inventory As Boolean = False)
         frm = New Form1
-        frm.fbdFSDir.SelectedPath = strPath
+        frm.fbdFSDir.SelectedPath = strRoot
         Answer("OK")
         frm.Show()
         If inventory Then frm.btnGo.PerformClick()
@@ -97,7 +97,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub InventoryCountsUsesInEveryPanelAndRecounts()
-        StartOn(strRoot, True)
+        StartOn(True)
         Dim expected() As String = {Item("Airspeed.gau", 2), Item("Altimeter.gau", 2), Item("Clock.gau", 1), Item("Fuel.gau", 0)}
         Assert.Equal(expected, Items())
         Assert.Equal("Update Inventory", frm.btnGo.Text)
@@ -111,7 +111,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SortByUsageThenByName()
-        StartOn(strRoot, True)
+        StartOn(True)
         frm.cboSortBy.SelectedIndex = 1
         Assert.Equal({Item("Fuel.gau", 0), Item("Clock.gau", 1), Item("Airspeed.gau", 2), Item("Altimeter.gau", 2)}, Items())
         frm.cboSortBy.SelectedIndex = 0
@@ -120,7 +120,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub InvalidSortTextWarnsWhenTheBoxIsLeft()
-        StartOn(strRoot, True)
+        StartOn(True)
         frm.cboSortBy.Text = "Size"
         Answer("OK")
         frm.ValidateChildren()
@@ -129,7 +129,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub CheckAllThenUncheckAll()
-        StartOn(strRoot, True)
+        StartOn(True)
         frm.btnChkAll.PerformClick()
         Assert.Equal(4, frm.clbGaugeList.CheckedItems.Count)
         frm.btnUnCheckAll.PerformClick()
@@ -138,14 +138,14 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub CheckNotUsedChecksOnlyUnusedGauges()
-        StartOn(strRoot, True)
+        StartOn(True)
         frm.btnCheckNotUsed.PerformClick()
         Assert.Equal({"Fuel.gau"}, CheckedNames())
     End Sub
 
     <Fact>
     Public Sub MoveCheckedMovesFilesOrReportsOnesAlreadyThere()
-        StartOn(strRoot, True)
+        StartOn(True)
         frm.clbGaugeList.SetItemChecked(2, True)
         frm.clbGaugeList.SetItemChecked(3, True)
         frm.fbdMoveDir.SelectedPath = strDest
@@ -165,7 +165,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub CopyCheckedCopiesFilesOrReportsOnesAlreadyThere()
-        StartOn(strRoot, True)
+        StartOn(True)
         frm.clbGaugeList.SetItemChecked(0, True)
         frm.clbGaugeList.SetItemChecked(3, True)
         frm.fbdMoveDir.SelectedPath = strDest
@@ -184,7 +184,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ExitAsksFirst()
-        StartOn(strRoot)
+        StartOn()
         Answer("No")
         frm.mnuExit.PerformClick()
         Assert.Equal("Exit?", captions.Last())
@@ -196,7 +196,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub AboutShowsTheProgramAndOkClosesIt()
-        StartOn(strRoot)
+        StartOn()
         frm.mnuAbout.PerformClick()
         Dim about As frmAbout = Application.OpenForms.OfType(Of frmAbout)().Single()
         Assert.Equal("Gauge Inventory v1.0", about.lblAbout.Text)
