@@ -85,35 +85,35 @@ Public Class Form1
         Try
 
             Dim line As String
-            Dim fileReader As New System.IO.StreamReader(dirName + "panel.cfg")
-            clbGaugeList.Items.Clear()
-            line = fileReader.ReadLine
-            Do
-                If line.ToLower.IndexOf("gauge") >= 0 Then
-                    ' Keeps the text after the first "=". For example, "gauge01=abc!xyz,1,2"
-                    ' becomes "abc!xyz,1,2" and then "abc.gau". A gauge line with neither "!" nor
-                    ' "," adds nothing.
-                    line = line.Remove(0, line.IndexOf("=") + 1)
-                    If line.IndexOf("!") >= 0 Then
-                        line = line.Substring(0, line.IndexOf("!"))
-                        intLengthOfArray += 1
-                        ' The array is always one slot longer than the names stored, so its last
-                        ' slot stays Nothing. With 3 names it has 4 slots. After go sorts it, that
-                        ' Nothing moves to index 0.
-                        ReDim Preserve strGaugeNames(intLengthOfArray)
-                        strGaugeNames(intLengthOfArray - 1) = line + ".gau"
-
-                    ElseIf line.IndexOf(",") >= 0 Then
-                        line = line.Substring(0, line.IndexOf(","))
-                        intLengthOfArray += 1
-                        ReDim Preserve strGaugeNames(intLengthOfArray)
-                        strGaugeNames(intLengthOfArray - 1) = line + ".gau"
-
-                    End If
-                End If
+            Using fileReader As New System.IO.StreamReader(dirName + "panel.cfg")
+                clbGaugeList.Items.Clear()
                 line = fileReader.ReadLine
-            Loop Until line Is Nothing
-            fileReader.Close()
+                Do Until line Is Nothing
+                    If line.ToLower.IndexOf("gauge") >= 0 Then
+                        ' Keeps the text after the first "=". For example, "gauge01=abc!xyz,1,2"
+                        ' becomes "abc!xyz,1,2" and then "abc.gau". A gauge line with neither "!" nor
+                        ' "," adds nothing.
+                        line = line.Remove(0, line.IndexOf("=") + 1)
+                        If line.IndexOf("!") >= 0 Then
+                            line = line.Substring(0, line.IndexOf("!"))
+                            intLengthOfArray += 1
+                            ' The array is always one slot longer than the names stored, so its last
+                            ' slot stays Nothing. With 3 names it has 4 slots. After go sorts it, that
+                            ' Nothing moves to index 0.
+                            ReDim Preserve strGaugeNames(intLengthOfArray)
+                            strGaugeNames(intLengthOfArray - 1) = line + ".gau"
+
+                        ElseIf line.IndexOf(",") >= 0 Then
+                            line = line.Substring(0, line.IndexOf(","))
+                            intLengthOfArray += 1
+                            ReDim Preserve strGaugeNames(intLengthOfArray)
+                            strGaugeNames(intLengthOfArray - 1) = line + ".gau"
+
+                        End If
+                    End If
+                    line = fileReader.ReadLine
+                Loop
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.ToString)
