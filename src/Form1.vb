@@ -127,7 +127,7 @@ Public Class Form1
         Dim i As Integer
         i = 0
         theFile = fbdFSDir.SelectedPath + "\gauges\"
-        ReDim strValidGauges(i + 1)
+        ReDim strValidGauges(i)
         strValidGauges(i) = Dir(theFile)
         Do While strValidGauges(i) <> ""
             If strValidGauges(i).Substring(strValidGauges(i).Length - 3).ToLower = "gau" Then

@@ -107,6 +107,12 @@ Public Class Form1Tests
         frm.btnGo.PerformClick()
         expected(3) = Item("Fuel.gau", 1)
         Assert.Equal(expected, Items())
+
+        For Each strGauge As String In Directory.GetFiles(Path.Combine(strRoot, "gauges"), "*.gau")
+            File.Delete(strGauge)
+        Next
+        frm.btnGo.PerformClick()
+        Assert.Empty(Items())
     End Sub
 
     <Fact>
