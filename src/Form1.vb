@@ -173,7 +173,7 @@ Public Class Form1
         Dim i As Integer = -1
         Try
             If fbdMoveDir.ShowDialog() = DialogResult.Cancel Then Exit Sub
-            Do
+            Do While i < clbGaugeList.Items.Count - 1
                 i = i + 1
                 If clbGaugeList.GetItemCheckState(i) = CheckState.Checked Then
                     Dim strGaugeList As String
@@ -186,11 +186,14 @@ Public Class Form1
                     i = -1
 
                 End If
-            Loop Until i >= clbGaugeList.Items.Count - 1
-        Catch ex As Exception
-            ' Any exception in the loop lands here. Items moved before it stay removed from the
-            ' list.
+            Loop
+        Catch ex As IOException When ex.GetType() Is GetType(IOException)
+            ' A plain IOException is a file of that name already in the destination. Other errors,
+            ' such as a missing gauge file, show their own message. Items moved before an error
+            ' stay removed from the list.
             MessageBox.Show("File(s) already Exist" + Chr(13) + Chr(10) + "please change destination directory or" + Chr(13) + Chr(10) + "delete files in destintion directory", "File already exists", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -298,7 +301,7 @@ Public Class Form1
         Try
             Dim i As Integer = -1
             If fbdMoveDir.ShowDialog() = DialogResult.Cancel Then Exit Sub
-            Do
+            Do While i < clbGaugeList.Items.Count - 1
                 i = i + 1
                 If clbGaugeList.GetItemCheckState(i) = CheckState.Checked Then
                     Dim strGaugeList As String
@@ -310,9 +313,11 @@ Public Class Form1
                     i = -1
 
                 End If
-            Loop Until i >= clbGaugeList.Items.Count - 1
-        Catch ex As Exception
+            Loop
+        Catch ex As IOException When ex.GetType() Is GetType(IOException)
             MessageBox.Show("File(s) already Exist" + Chr(13) + Chr(10) + "please change destination directory or" + Chr(13) + Chr(10) + "delete files in destintion directory", "File already exists", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
