@@ -63,7 +63,7 @@ Public Class Form1
                     intNumberOfUsages += 1
                 End If
             Next
-            clbGaugeList.Items.Add(strValidGauges(i) + Chr(9) + Chr(9) + CStr(intNumberOfUsages))
+            clbGaugeList.Items.Add(strValidGauges(i) + ControlChars.Tab + ControlChars.Tab + CStr(intNumberOfUsages))
             intNumberOfUsages = 0
         Next
         btnGo.Text = "Update Inventory"
@@ -178,7 +178,7 @@ Public Class Form1
                 If clbGaugeList.GetItemCheckState(i) = CheckState.Checked Then
                     Dim strGaugeList As String
                     strGaugeList = clbGaugeList.Items(i).ToString
-                    strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(Chr(9)))
+                    strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(ControlChars.Tab))
                     File.Move(fbdFSDir.SelectedPath.ToString() + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath.ToString() + "\" + strGaugeList)
                     clbGaugeList.Items.RemoveAt(i)
                     ' Removing an item shifts the ones after it up, so the scan restarts from the
@@ -191,7 +191,7 @@ Public Class Form1
             ' A plain IOException is a file of that name already in the destination. Other errors,
             ' such as a missing gauge file, show their own message. Items moved before an error
             ' stay removed from the list.
-            MessageBox.Show("File(s) already Exist" + Chr(13) + Chr(10) + "please change destination directory or" + Chr(13) + Chr(10) + "delete files in destintion directory", "File already exists", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("File(s) already Exist" + ControlChars.CrLf + "please change destination directory or" + ControlChars.CrLf + "delete files in destintion directory", "File already exists", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -222,7 +222,7 @@ Public Class Form1
             For intCount = 0 To strGaugeList.Length - 1
                 ' Items are the name, two tabs, then the count. Skipping the first tab and one
                 ' more character leaves the count, so "abc.gau<tab><tab>3" gives "3".
-                strName = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(Chr(9)) + 2)
+                strName = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(ControlChars.Tab) + 2)
                 ReDim Preserve intUsage(intCount)
                 ' Counts above 32767 do not fit Int16 and make Convert.ToInt16 throw.
                 intUsage(intCount) = Convert.ToInt16(strName)
@@ -285,7 +285,7 @@ Public Class Form1
         Dim intCount, intUsage As Integer
         Dim strName As String
         For intCount = 0 To strGaugeList.Length - 1
-            strName = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(Chr(9)) + 2)
+            strName = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(ControlChars.Tab) + 2)
             intUsage = Convert.ToInt16(strName)
             If intUsage = 0 Then
                 ' This only checks boxes, so gauges that are in use and already checked stay
@@ -306,7 +306,7 @@ Public Class Form1
                 If clbGaugeList.GetItemCheckState(i) = CheckState.Checked Then
                     Dim strGaugeList As String
                     strGaugeList = clbGaugeList.Items(i).ToString
-                    strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(Chr(9)))
+                    strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(ControlChars.Tab))
                     File.Copy(fbdFSDir.SelectedPath.ToString() + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath.ToString() + "\" + strGaugeList)
                     ' Unchecking the copied item keeps the restarted scan from copying it again.
                     clbGaugeList.SetItemChecked(i, False)
@@ -315,7 +315,7 @@ Public Class Form1
                 End If
             Loop
         Catch ex As IOException When ex.GetType() Is GetType(IOException)
-            MessageBox.Show("File(s) already Exist" + Chr(13) + Chr(10) + "please change destination directory or" + Chr(13) + Chr(10) + "delete files in destintion directory", "File already exists", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("File(s) already Exist" + ControlChars.CrLf + "please change destination directory or" + ControlChars.CrLf + "delete files in destintion directory", "File already exists", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -64,11 +64,11 @@ Public Class Form1Tests
     End Function
 
     Private Function CheckedNames() As String()
-        Return frm.clbGaugeList.CheckedItems.Cast(Of String).Select(Function(s) s.Substring(0, s.IndexOf(Chr(9)))).ToArray()
+        Return frm.clbGaugeList.CheckedItems.Cast(Of String).Select(Function(s) s.Substring(0, s.IndexOf(ControlChars.Tab))).ToArray()
     End Function
 
     Private Shared Function Item(ByVal strName As String, ByVal intCount As Integer) As String
-        Return strName + Chr(9) + Chr(9) + CStr(intCount)
+        Return strName + ControlChars.Tab + ControlChars.Tab + CStr(intCount)
     End Function
 
     <Fact>
