@@ -24,7 +24,7 @@ Public Class Form1
                 Me.Close()
                 Exit Sub
             End If
-        Loop Until fileFinder(fbdFSDir.SelectedPath.ToString(), "fs9.exe") = fbdFSDir.SelectedPath.ToString()
+        Loop Until fileFinder(fbdFSDir.SelectedPath, "fs9.exe") = fbdFSDir.SelectedPath
     End Sub
 
     Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
@@ -179,7 +179,7 @@ Public Class Form1
                     Dim strGaugeList As String
                     strGaugeList = clbGaugeList.Items(i).ToString
                     strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(ControlChars.Tab))
-                    File.Move(fbdFSDir.SelectedPath.ToString() + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath.ToString() + "\" + strGaugeList)
+                    File.Move(fbdFSDir.SelectedPath + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath + "\" + strGaugeList)
                     clbGaugeList.Items.RemoveAt(i)
                     ' Removing an item shifts the ones after it up, so the scan restarts from the
                     ' top.
@@ -307,7 +307,7 @@ Public Class Form1
                     Dim strGaugeList As String
                     strGaugeList = clbGaugeList.Items(i).ToString
                     strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(ControlChars.Tab))
-                    File.Copy(fbdFSDir.SelectedPath.ToString() + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath.ToString() + "\" + strGaugeList)
+                    File.Copy(fbdFSDir.SelectedPath + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath + "\" + strGaugeList)
                     ' Unchecking the copied item keeps the restarted scan from copying it again.
                     clbGaugeList.SetItemChecked(i, False)
                     i = -1
