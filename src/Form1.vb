@@ -123,12 +123,12 @@ Public Class Form1
 
     Private Sub getValidGaugeNames()
 
-        Dim theFile As String
+        Dim strGaugesDir As String
         Dim i As Integer
         i = 0
-        theFile = fbdFSDir.SelectedPath + "\gauges\"
+        strGaugesDir = fbdFSDir.SelectedPath + "\gauges\"
         ReDim strValidGauges(i)
-        strValidGauges(i) = Dir(theFile)
+        strValidGauges(i) = Dir(strGaugesDir)
         Do While strValidGauges(i) <> ""
             If strValidGauges(i).Substring(strValidGauges(i).Length - 3).ToLower = "gau" Then
                 i += 1
@@ -176,10 +176,10 @@ Public Class Form1
             Do While i < clbGaugeList.Items.Count - 1
                 i = i + 1
                 If clbGaugeList.GetItemCheckState(i) = CheckState.Checked Then
-                    Dim strGaugeList As String
-                    strGaugeList = clbGaugeList.Items(i).ToString
-                    strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(ControlChars.Tab))
-                    File.Move(fbdFSDir.SelectedPath + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath + "\" + strGaugeList)
+                    Dim strGaugeName As String
+                    strGaugeName = clbGaugeList.Items(i).ToString
+                    strGaugeName = strGaugeName.Substring(0, strGaugeName.IndexOf(ControlChars.Tab))
+                    File.Move(fbdFSDir.SelectedPath + "\gauges\" + strGaugeName, fbdMoveDir.SelectedPath + "\" + strGaugeName)
                     clbGaugeList.Items.RemoveAt(i)
                     ' Removing an item shifts the ones after it up, so the scan restarts from the
                     ' top.
@@ -206,7 +206,7 @@ Public Class Form1
 
     Private Sub cboSortBy_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSortBy.SelectedValueChanged
         Dim strGaugeList() As String
-        Dim strName As String
+        Dim strUsage As String
         Dim intCount As Integer
         Dim intUsage() As Int16
         ReDim strGaugeList(clbGaugeList.Items.Count)
@@ -222,10 +222,10 @@ Public Class Form1
             For intCount = 0 To strGaugeList.Length - 1
                 ' Items are the name, two tabs, then the count. Skipping the first tab and one
                 ' more character leaves the count, so "abc.gau<tab><tab>3" gives "3".
-                strName = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(ControlChars.Tab) + 2)
+                strUsage = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(ControlChars.Tab) + 2)
                 ReDim Preserve intUsage(intCount)
                 ' Counts above 32767 do not fit Int16 and make Convert.ToInt16 throw.
-                intUsage(intCount) = Convert.ToInt16(strName)
+                intUsage(intCount) = Convert.ToInt16(strUsage)
             Next
             ' intUsage(k) holds the count parsed from strGaugeList(k), so the two arrays line up
             ' by index.
@@ -283,10 +283,10 @@ Public Class Form1
         ReDim strGaugeList(clbGaugeList.Items.Count - 1)
         clbGaugeList.Items.CopyTo(strGaugeList, 0)
         Dim intCount, intUsage As Integer
-        Dim strName As String
+        Dim strUsage As String
         For intCount = 0 To strGaugeList.Length - 1
-            strName = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(ControlChars.Tab) + 2)
-            intUsage = Convert.ToInt16(strName)
+            strUsage = strGaugeList(intCount).Substring(strGaugeList(intCount).IndexOf(ControlChars.Tab) + 2)
+            intUsage = Convert.ToInt16(strUsage)
             If intUsage = 0 Then
                 ' This only checks boxes, so gauges that are in use and already checked stay
                 ' checked.
@@ -304,10 +304,10 @@ Public Class Form1
             Do While i < clbGaugeList.Items.Count - 1
                 i = i + 1
                 If clbGaugeList.GetItemCheckState(i) = CheckState.Checked Then
-                    Dim strGaugeList As String
-                    strGaugeList = clbGaugeList.Items(i).ToString
-                    strGaugeList = strGaugeList.Substring(0, strGaugeList.IndexOf(ControlChars.Tab))
-                    File.Copy(fbdFSDir.SelectedPath + "\gauges\" + strGaugeList, fbdMoveDir.SelectedPath + "\" + strGaugeList)
+                    Dim strGaugeName As String
+                    strGaugeName = clbGaugeList.Items(i).ToString
+                    strGaugeName = strGaugeName.Substring(0, strGaugeName.IndexOf(ControlChars.Tab))
+                    File.Copy(fbdFSDir.SelectedPath + "\gauges\" + strGaugeName, fbdMoveDir.SelectedPath + "\" + strGaugeName)
                     ' Unchecking the copied item keeps the restarted scan from copying it again.
                     clbGaugeList.SetItemChecked(i, False)
                     i = -1
